@@ -59,7 +59,9 @@ Partial Public Class UCDateAndTime
     ''' </summary>
     Private Sub DateAndTime_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         myDate.DisplayDate = myValue.Date
-        myDate.SelectedDate = myValue.Date
+        ' The time goes in before the date, so the change events do not take a missing time as
+        ' midnight and write that back into myValue.
         myTime.Value = myValue
+        myDate.SelectedDate = myValue.Date
     End Sub
 End Class

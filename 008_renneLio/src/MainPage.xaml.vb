@@ -33,50 +33,50 @@ Partial Public Class MainPage
         ' ListBoxItem elements themselves; items supplied as data objects would match no branch.
         If e.AddedItems(0) Is MultipleSchedules Then
             ' For example, picking MultipleSchedules creates
-            ' zalvevikScheduleSLMultipleSchedules.MainPage and adds it as AppHolder's only child.
-            Dim MultiSchedules As New zalvevikScheduleSLMultipleSchedules.MainPage
+            ' dbiScheduleSLMultipleSchedules.MainPage and adds it as AppHolder's only child.
+            Dim MultiSchedules As New dbiScheduleSLMultipleSchedules.MainPage
             AppHolder.Children.Add(MultiSchedules)
         ElseIf e.AddedItems(0) Is ListFeatures Then
-            Dim listfeaturesapp As New zalvevikScheduleSLListFeatures.MainPage
+            Dim listfeaturesapp As New dbiScheduleSLListFeatures.MainPage
             AppHolder.Children.Add(listfeaturesapp)
         ElseIf e.AddedItems(0) Is Printing Then
-            Dim printingapp As New zalvevikScheduleSLPrinting.MainPage
+            Dim printingapp As New dbiScheduleSLPrinting.MainPage
             AppHolder.Children.Add(printingapp)
         ElseIf e.AddedItems(0) Is ScheduleNotes Then
-            Dim schedulenotesapp As New zalvevikScheduleSLScheduleNotes.MainPage
+            Dim schedulenotesapp As New dbiScheduleSLScheduleNotes.MainPage
             AppHolder.Children.Add(schedulenotesapp)
         ElseIf e.AddedItems(0) Is Themes Then
-            Dim themesapp As New zalvevikScheduleSLThemes.MainPage
+            Dim themesapp As New dbiScheduleSLThemes.MainPage
             AppHolder.Children.Add(themesapp)
         ElseIf e.AddedItems(0) Is TimeBarCustomDialog Then
-            Dim timeBarcustomDialogapp As New zalvevikScheduleSLTimeBarCustomDialog.MainPage
+            Dim timeBarcustomDialogapp As New dbiScheduleSLTimeBarCustomDialog.MainPage
             AppHolder.Children.Add(timeBarcustomDialogapp)
         ElseIf e.AddedItems(0) Is TimeTypes Then
-            Dim TimeTypesapp As New zalvevikScheduleSLTimeTypes.MainPage
+            Dim TimeTypesapp As New dbiScheduleSLTimeTypes.MainPage
             AppHolder.Children.Add(TimeTypesapp)
         ElseIf e.AddedItems(0) Is ActionHistory Then
-            Dim ActionHistoryapp As New zalvevikScheduleSLActionHistory.MainPage
+            Dim ActionHistoryapp As New dbiScheduleSLActionHistory.MainPage
             AppHolder.Children.Add(ActionHistoryapp)
         ElseIf e.AddedItems(0) Is EditModes Then
             Dim EditModesapp As New lorleNix.MainPage
             AppHolder.Children.Add(EditModesapp)
         ElseIf e.AddedItems(0) Is ExtraFeatures Then
-            Dim ExtraFeaturesapp As New zalvevikScheduleSLExtraFeatures.MainPage
+            Dim ExtraFeaturesapp As New dbiScheduleSLExtraFeatures.MainPage
             AppHolder.Children.Add(ExtraFeaturesapp)
         ElseIf e.AddedItems(0) Is GuideLines Then
-            Dim GuideLinesapp As New zalvevikScheduleSLGuidelines.MainPage
+            Dim GuideLinesapp As New dbiScheduleSLGuidelines.MainPage
             AppHolder.Children.Add(GuideLinesapp)
         ElseIf e.AddedItems(0) Is ScheduleColors Then
-            Dim ScheduleColorsapp As New zalvevikScheduleSLScheduleColors.MainPage
+            Dim ScheduleColorsapp As New dbiScheduleSLScheduleColors.MainPage
             AppHolder.Children.Add(ScheduleColorsapp)
         ElseIf e.AddedItems(0) Is TimeBarFeatures Then
-            Dim TimeBarFeaturesapp As New zalvevikScheduleSLTimeBarFeatures.MainPage
+            Dim TimeBarFeaturesapp As New dbiScheduleSLTimeBarFeatures.MainPage
             AppHolder.Children.Add(TimeBarFeaturesapp)
         ElseIf e.AddedItems(0) Is UserDrawn Then
-            Dim UserDrawnapp As New zalvevikScheduleSLUserDrawn.MainPage
+            Dim UserDrawnapp As New dbiScheduleSLUserDrawn.MainPage
             AppHolder.Children.Add(UserDrawnapp)
         ElseIf e.AddedItems(0) Is XMLData Then
-            Dim XMLDataapp As New zalvevikScheduleSLXMLData.MainPage
+            Dim XMLDataapp As New dbiScheduleSLXMLData.MainPage
             AppHolder.Children.Add(XMLDataapp)
         ElseIf e.AddedItems(0) Is MVVM Then
             ' Adding a demonstration needs both a named ListBoxItem in the list and a matching
