@@ -78,6 +78,7 @@ Namespace System.Windows
 
         Public Sub RaiseExit()
             RaiseEvent [Exit](Me, EventArgs.Empty)
+            Global.System.IO.IsolatedStorage.IsolatedStorageSettings.SaveOnExit()
         End Sub
 
         ''' <summary>Raises UnhandledException for an exception that escaped a handler; returns whether the app handled it.</summary>

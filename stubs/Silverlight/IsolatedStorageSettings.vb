@@ -34,6 +34,11 @@ Namespace System.IO.IsolatedStorage
             _applicationSettings = Nothing
         End Sub
 
+        ''' <summary>As in Silverlight, the settings in use are saved when the application closes (Application.RaiseExit).</summary>
+        Friend Shared Sub SaveOnExit()
+            If _applicationSettings IsNot Nothing Then _applicationSettings.Save()
+        End Sub
+
         Default Public Property Item(key As String) As Object
             Get
                 Return _values(key)
