@@ -14,4 +14,19 @@ Public Class ListFeaturesTests
         Assert.Equal(task.Cells(2).DateTime, task.TimeBars(0).End)
     End Sub
 
+    <Fact>
+    Public Sub MovingOrSizingABarRewritesItsRowsCells()
+        Dim schedule = Find(Of dbiScheduleSL)(Start("001"), "DbiScheduleSL1")
+        Dim task = schedule.Items(1).Items(0)
+        Dim bar = task.TimeBars(0)
+        schedule.UserMoveTimeBar(bar, bar.Start.AddDays(3))
+        Assert.Equal("2 days", task.Cells(1).Text)
+        Assert.Equal(bar.End, task.Cells(2).DateTime)
+        Assert.Equal(bar.End.ToShortDateString(), task.Cells(2).Text)
+        schedule.UserSizeTimeBar(bar, bar.Start, bar.Start.AddDays(5).AddHours(20))
+        Assert.Equal("5 days", task.Cells(1).Text)
+        Assert.Equal(5.0, task.Cells(1).Double)
+        Assert.Equal(bar.End, task.Cells(2).DateTime)
+    End Sub
+
 End Class
