@@ -1,5 +1,5 @@
 ''' <summary>
-''' Holds only StartDate; no schedule settings are applied here.
+''' Holds the StartDate that ApplySettings sets when it loads the demo's schedule and rows.
 ''' </summary>
 Public Class UserDrawnDemoApplicationSettings
     Public StartDate As Date

@@ -574,7 +574,7 @@ Namespace Dbi.SLControl.dbiSchedule
 
 #Region "User gestures"
         Public Function UserInsertTimeBar(row As dbiListItem, start As Date, [end] As Date) As dbiTimeBarItem
-            If row.ReadOnly OrElse (row.MaxTimeBars > 0 AndAlso row.TimeBars.Count >= row.MaxTimeBars) Then Return Nothing
+            If Not TakesBar(row) Then Return Nothing
             Dim bar As New dbiTimeBarItem(start, [end])
             row.TimeBars.Add(bar)
             _historyGroup += 1
@@ -584,10 +584,16 @@ Namespace Dbi.SLControl.dbiSchedule
             Return bar
         End Function
 
+        ''' <summary>A read-only row, or one holding MaxTimeBars bars, takes no new bar.</summary>
+        Private Shared Function TakesBar(row As dbiListItem) As Boolean
+            Return Not row.ReadOnly AndAlso (row.MaxTimeBars <= 0 OrElse row.TimeBars.Count < row.MaxTimeBars)
+        End Function
+
         Public Sub UserMoveTimeBar(bar As dbiTimeBarItem, newStart As Date, Optional toRow As dbiListItem = Nothing)
             Dim fromRow As dbiListItem = RowOf(bar)
             If fromRow Is Nothing OrElse bar.Locked Then Return
             If toRow Is Nothing Then toRow = fromRow
+            If toRow IsNot fromRow AndAlso Not TakesBar(toRow) Then Return
             Dim h As New dbiHistoryItem With {.ActionType = dbiHistoryItem.enumActionType.Move, .ListItem = fromRow, .NewListItem = toRow,
                 .TimeBarItem = bar, .OldStart = bar.Start, .OldEnd = bar.End}
             Dim duration As TimeSpan = bar.End - bar.Start
