@@ -27,10 +27,6 @@ Namespace dbiScheduleSLDB
 
         Public Sub New(ByVal schedule As dbiScheduleSL, ByVal name As String)
 
-            If schedule Is Nothing Then
-                Throw New ArgumentNullException("schedule")
-            End If
-
             mySchedule = schedule
             If String.IsNullOrEmpty(name) Then
                 myName = "dbiScheduleSL"
@@ -100,10 +96,6 @@ Namespace dbiScheduleSLDB
         Public Function SaveAll2LocalDirectory(ByVal fileName As String) As Exception
 
             Try
-                If String.IsNullOrEmpty(fileName) Then
-                    Throw New ArgumentException("A file name is needed to save the schedule.", "fileName")
-                End If
-
                 Dim document As XDocument = BuildDocument()
                 Dim folder As String = LocalFolder()
 
@@ -148,12 +140,7 @@ Namespace dbiScheduleSLDB
 
         Private Function LocalFolder() As String
 
-            Dim folder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments, Environment.SpecialFolderOption.DoNotVerify)
-            If String.IsNullOrEmpty(folder) Then
-                Throw New DirectoryNotFoundException("The user's documents folder is not known on this machine.")
-            End If
-
-            Return folder
+            Return Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments, Environment.SpecialFolderOption.DoNotVerify)
 
         End Function
 
