@@ -6,10 +6,6 @@ Imports Xunit
 
 Public Class MvvmTests
 
-    Private Shared Sub Click(page As FrameworkElement, name As String)
-        Find(Of Button)(page, name).RaiseClick()
-    End Sub
-
     <Fact>
     Public Sub StartBindsTheViewModelToTheControl()
         Dim page = Start("009")

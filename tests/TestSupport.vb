@@ -35,4 +35,12 @@ Public Module Apps
         Return CType(page.FindName(name), T)
     End Function
 
+    Public Sub Click(ByVal page As FrameworkElement, ByVal name As String)
+        Find(Of Button)(page, name).RaiseClick()
+    End Sub
+
+    Public Sub Check(ByVal page As FrameworkElement, ByVal name As String, Optional ByVal value As Boolean = True)
+        Find(Of Primitives.ToggleButton)(page, name).IsChecked = value
+    End Sub
+
 End Module

@@ -7,10 +7,6 @@ Imports Xunit
 
 Public Class TimeBarFeaturesTests
 
-    Private Shared Sub Check(page As FrameworkElement, name As String, Optional value As Boolean = True)
-        Find(Of ToggleButton)(page, name).IsChecked = value
-    End Sub
-
     <Fact>
     Public Sub TimeBarTabOptionsChangeTheBarAndWrapMovesInsideAlignmentsToTheTop()
         Dim page = Hosted("TimeBarFeatures")

@@ -6,10 +6,6 @@ Imports Xunit
 
 Public Class TimeTypesTests
 
-    Private Shared Sub Check(page As FrameworkElement, name As String, Optional value As Boolean = True)
-        Find(Of ToggleButton)(page, name).IsChecked = value
-    End Sub
-
     Private Shared Function Labels(schedule As dbiScheduleSL) As List(Of String)
         schedule.Invalidate()
         Dim texts = schedule.Canvas.Children.OfType(Of TextBlock)().Select(Function(t) t.Text).ToList()

@@ -44,10 +44,6 @@ Public Class XMLDataTests
         Return Find(Of dbiScheduleSL)(page, "DbiScheduleSL1")
     End Function
 
-    Private Shared Sub Click(page As FrameworkElement, button As String)
-        Find(Of Button)(page, button).RaiseClick()
-    End Sub
-
     <Fact>
     Public Sub FirstDrawShowsTodaysWorkingDayWithLoadsOff()
         Dim page = Start("005")
