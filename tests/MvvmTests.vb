@@ -73,13 +73,19 @@ Public Class MvvmTests
     End Sub
 
     <Fact>
-    Public Sub ConverterNamesTheLinkByDayAndBars()
-        Dim schedule = Find(Of dbiScheduleSL)(Start("009"), "dbiScheduleSL1")
+    Public Sub LinkListShowsEachLinkByDayAndBars()
+        Dim page = Start("009")
+        Dim schedule = Find(Of dbiScheduleSL)(page, "dbiScheduleSL1")
         Dim monday = schedule.Schedules(0).Start
         Dim first = schedule.UserInsertTimeBar(schedule.Items(0).Items(0), monday, monday.AddHours(1))
         Dim second = schedule.UserInsertTimeBar(schedule.Items(1).Items(0), monday, monday.AddHours(1))
-        Dim text = New valdaZo.valdaZo.Link2StringConverter().Convert(schedule.UserLinkTimeBars(first, second), GetType(String), Nothing, Nothing)
-        Assert.Equal("Monday ... TimeBar 1 to TimeBar 2", CStr(text))
+        Dim third = schedule.UserInsertTimeBar(schedule.Items(2).Items(0), monday, monday.AddHours(1))
+        schedule.UserLinkTimeBars(first, second)
+        schedule.UserLinkTimeBars(third, first)
+        Dim shown = Function() Find(Of ListBox)(page, "listBox1").GetChildElements().Cast(Of TextBlock)().Select(Function(t) t.Text)
+        Assert.Equal({"Monday ... TimeBar 1 to TimeBar 2", "Monday ... TimeBar 3 to TimeBar 1"}, shown())
+        schedule.UserUnlinkTimeBars(first, second)
+        Assert.Equal({"Monday ... TimeBar 3 to TimeBar 1"}, shown())
     End Sub
 
 End Class

@@ -44,6 +44,13 @@ Public Class TimeBarCustomDialogTests
     End Sub
 
     <Fact>
+    Public Sub InsideTheDemoBrowserAnInsertedBarOpensTheDialog()
+        Dim s = Find(Of dbiScheduleSL)(Hosted("TimeBarCustomDialog"), "DbiScheduleSL1")
+        Dim bar = s.UserInsertTimeBar(s.Items(0), Today.AddHours(1), Today.AddHours(2))
+        Assert.Same(bar, Dialog().DataContext)
+    End Sub
+
+    <Fact>
     Public Sub DoubleClickEditsTheBarAndCancelRestoresEveryValue()
         Dim s = Schedule()
         Dim bar = s.Items(3).TimeBars(0)

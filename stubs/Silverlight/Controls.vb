@@ -59,7 +59,7 @@ Namespace System.Windows.Controls
         Protected Overrides Sub InsertItem(index As Integer, item As Object)
             MyBase.InsertItem(index, item)
             _owner.Attach(item)
-            TryCast(_owner, Selector)?.OnItemsChanged()
+            _owner.OnItemsChanged()
         End Sub
 
         Protected Overrides Sub SetItem(index As Integer, item As Object)
@@ -67,14 +67,14 @@ Namespace System.Windows.Controls
             MyBase.SetItem(index, item)
             _owner.Detach(old)
             _owner.Attach(item)
-            TryCast(_owner, Selector)?.OnItemsChanged()
+            _owner.OnItemsChanged()
         End Sub
 
         Protected Overrides Sub RemoveItem(index As Integer)
             Dim old As Object = Me(index)
             MyBase.RemoveItem(index)
             _owner.Detach(old)
-            TryCast(_owner, Selector)?.OnItemsChanged()
+            _owner.OnItemsChanged()
         End Sub
 
         Protected Overrides Sub ClearItems()
@@ -83,7 +83,7 @@ Namespace System.Windows.Controls
             For Each old In olds
                 _owner.Detach(old)
             Next
-            TryCast(_owner, Selector)?.OnItemsChanged()
+            _owner.OnItemsChanged()
         End Sub
     End Class
 
@@ -344,6 +344,8 @@ Namespace System.Windows.Controls
         Public Shared ReadOnly ItemsSourceProperty As DependencyProperty = DependencyProperty.Register("ItemsSource", GetType(IEnumerable), GetType(ItemsControl), New PropertyMetadata(Nothing, AddressOf OnItemsSourceChanged))
 
         Private ReadOnly _items As ItemCollection
+        Private ReadOnly _generated As New List(Of Object)
+        Private _itemTemplate As DataTemplate
 
         Public Sub New()
             _items = New ItemCollection(Me)
@@ -366,6 +368,29 @@ Namespace System.Windows.Controls
         End Property
 
         Public Property ItemTemplate As DataTemplate
+            Get
+                Return _itemTemplate
+            End Get
+            Set(value As DataTemplate)
+                _itemTemplate = value
+                OnItemsChanged()
+            End Set
+        End Property
+
+        ''' <summary>With an ItemTemplate, builds the template for each item, with the item as its DataContext.</summary>
+        Friend Overridable Sub OnItemsChanged()
+            For Each old In _generated
+                Detach(old)
+            Next
+            _generated.Clear()
+            If _itemTemplate Is Nothing Then Return
+            For Each item In _items
+                Dim element = CType(_itemTemplate.LoadContent(), FrameworkElement)
+                element.DataContext = item
+                _generated.Add(element)
+                Attach(element)
+            Next
+        End Sub
 
         Private Shared Sub OnItemsSourceChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim owner = CType(d, ItemsControl)
@@ -388,8 +413,9 @@ Namespace System.Windows.Controls
             Next
         End Sub
 
+        ''' <summary>What the items control shows: the items, or what their template built.</summary>
         Public Overrides Function GetChildElements() As IEnumerable(Of Object)
-            Return _items
+            Return If(_itemTemplate Is Nothing, _items, _generated)
         End Function
     End Class
 
@@ -579,7 +605,8 @@ Namespace System.Windows.Controls.Primitives
         End Sub
 
         ''' <summary>A removed selected item clears the selection; a moved one keeps it at its new index.</summary>
-        Friend Sub OnItemsChanged()
+        Friend Overrides Sub OnItemsChanged()
+            MyBase.OnItemsChanged()
             Dim item As Object = SelectedItem
             If item Is Nothing Then Return
             Dim index = Items.IndexOf(item)

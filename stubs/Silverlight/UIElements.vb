@@ -91,9 +91,22 @@ Namespace System.Windows
 
     Public Delegate Sub RoutedPropertyChangedEventHandler(Of T)(sender As Object, e As RoutedPropertyChangedEventArgs(Of T))
 
-    ''' <summary>A template as XAML declares it; nothing is generated from it.</summary>
+    ''' <summary>A template as XAML declares it; LoadContent builds its content anew each time.</summary>
     Public Class DataTemplate
         Inherits DependencyObject
+
+        Friend Property Builder As Func(Of DependencyObject)
+
+        Public Function LoadContent() As DependencyObject
+            Return If(Builder Is Nothing, Nothing, Builder.Invoke())
+        End Function
+    End Class
+
+    ''' <summary>A style as XAML declares it, for elements of its target type.</summary>
+    Public Class Style
+        Inherits DependencyObject
+
+        Public Property TargetType As Type
     End Class
 
     Public MustInherit Class UIElement
@@ -153,6 +166,8 @@ Namespace System.Windows
         Public Event DataContextChanged As EventHandler(Of DependencyPropertyChangedEventArgs)
 
         Public Property Name As String = ""
+
+        Public Property Style As Style
 
         Public Property Tag As Object
             Get
