@@ -16,9 +16,9 @@ Public Class ExtraFeaturesTests
     <Fact>
     Public Sub LeftClickOnALineArrowScrollsToTheRowsNextOrPreviousBar()
         Dim schedule = Find(Of dbiScheduleSL)(Start("015"), "dbiScheduleSL1")
-        schedule.ScheduleAreaWidth = 300
-        schedule.UserClickLineArrow(schedule.Items(2), enumLineArrowDirection.Down, MouseButtons.Left)
-        Assert.Equal(8.0, schedule.SchedScrollValue)
+        ' The plug-in's 1024 pixels show about 13 of the 48 hours.
+        schedule.UserClickLineArrow(schedule.Items(4), enumLineArrowDirection.Down, MouseButtons.Left)
+        Assert.Equal(16.0, schedule.SchedScrollValue)
         schedule.UserClickLineArrow(schedule.Items(1), enumLineArrowDirection.Up, MouseButtons.Left)
         Assert.Equal(4.0, schedule.SchedScrollValue)
     End Sub
@@ -26,7 +26,6 @@ Public Class ExtraFeaturesTests
     <Fact>
     Public Sub OtherButtonOrNoBarBeyondLeavesTheScroll()
         Dim schedule = Find(Of dbiScheduleSL)(Start("015"), "dbiScheduleSL1")
-        schedule.ScheduleAreaWidth = 300
         schedule.UserClickLineArrow(schedule.Items(5), enumLineArrowDirection.Down, MouseButtons.Right)
         schedule.UserClickLineArrow(schedule.Items(0), enumLineArrowDirection.Up, MouseButtons.Left)
         Assert.Equal(0.0, schedule.SchedScrollValue)

@@ -35,6 +35,8 @@ Public Class ScheduleNotesTests
         Dim rooms = s.Items.SelectMany(Function(f) f.Items).ToList()
         Assert.Equal(14, rooms.Sum(Function(r) r.TimeBars.Count))
         Assert.Equal(5, rooms.Sum(Function(r) r.Notes.Count))
+        ' The plug-in's 1024 pixels less the list's 130 and 25.
+        Assert.Equal(869.0, s.ScheduleAreaWidth)
     End Sub
 
     <Fact>

@@ -12,6 +12,7 @@ Public Class TimeBarFeaturesTests
         Dim page = Hosted("TimeBarFeatures")
         Dim schedule = Find(Of dbiScheduleSL)(page, "dbiScheduleSL1")
         Dim bar = schedule.Items(1).TimeBars(0)
+        Assert.Equal({Today, Today.AddMonths(1)}, {schedule.Schedules(0).Start, schedule.Schedules(0).End})
         Check(page, "radLoB")
         Assert.Equal(enumBarTextAlign.LiBL, bar.TextAlign)
         Check(page, "chkWordWrap")

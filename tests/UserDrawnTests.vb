@@ -58,6 +58,8 @@ Public Class UserDrawnTests
         Assert.Equal(Color.FromArgb(255, 192, 0, 192), CType(booking.Fill, SolidColorBrush).Color)
 
         schedule.UserMoveTimeBar(bar, bar.Start.AddMinutes(150))
+        ' Wide enough to show the four weeks in hours as well.
+        schedule.ScheduleAreaWidth = 28 * 24 * schedule.TimeDistance
         For Each timeType In {enumTimeType.Days, enumTimeType.HourMinutes}
             schedule.Schedules(0).TimeType = timeType
             schedule.Invalidate()

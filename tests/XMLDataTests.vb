@@ -107,7 +107,7 @@ Public Class XMLDataTests
             Dim page = Start("005")
             Dim s = Schedule(page)
             s.Items(0).TimeBars.Add(New dbiTimeBarItem(Today.AddHours(8), Today.AddHours(9.5)) With {.Text = "Budget"})
-            s.Items(1).TimeBars.Add(New dbiTimeBarItem(Today.AddHours(13), Today.AddHours(14)) With {.Text = "Review"})
+            s.Items(1).TimeBars.Add(New dbiTimeBarItem(Today.AddHours(13), Today.AddHours(14)) With {.Text = "Review", .TextAlign = enumBarTextAlign.Center})
             s.Items(1).Items.Add(New dbiListItem("Projector"))
             Dim saved = Host.Describe(s)
             Click(page, "ButtonSave2" & kind)
@@ -119,6 +119,7 @@ Public Class XMLDataTests
             Click(page, "ButtonLoadFrom" & kind)
             Assert.Empty(MessageBox.Shown)
             Assert.Equal(saved, Host.Describe(s))
+            Assert.Equal(enumBarTextAlign.Center, s.Items(1).TimeBars(0).TextAlign)
         Next
     End Sub
 

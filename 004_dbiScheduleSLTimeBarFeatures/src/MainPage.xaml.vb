@@ -19,6 +19,8 @@ Partial Public Class MainPage
 	''' </summary>
 	Public Sub New()
 
+		' Every Apply method dates its schedule from StartDate.
+		SampleData.StartDate = Today
 		InitializeComponent()
 
 	End Sub

@@ -155,8 +155,8 @@ Namespace dbiScheduleSLDB
 #Region " XML "
 
         ''' <summary>
-        ''' The control's content as XML: schedules (Start, End, TimeType), rows (cell texts, bars,
-        ''' child rows) and custom areas (Start, End, Daily).
+        ''' The control's content as XML: schedules (Start, End, TimeType), rows (cell texts, bars
+        ''' with their text alignment, child rows) and custom areas (Start, End, Daily).
         ''' </summary>
         Private Function BuildDocument() As XDocument
 
@@ -197,7 +197,8 @@ Namespace dbiScheduleSLDB
                 element.Add(New XElement("TimeBar",
                                          New XAttribute("Start", bar.Start),
                                          New XAttribute("End", bar.End),
-                                         New XAttribute("Text", If(bar.Text, ""))))
+                                         New XAttribute("Text", If(bar.Text, "")),
+                                         New XAttribute("TextAlign", bar.TextAlign.ToString())))
             Next
 
             For Each child As dbiListItem In item.Items
@@ -275,6 +276,7 @@ Namespace dbiScheduleSLDB
                 bar.Start = ReadDate(barElement, "Start")
                 bar.End = ReadDate(barElement, "End")
                 bar.Text = ReadText(barElement, "Text")
+                bar.TextAlign = CType([Enum].Parse(GetType(enumBarTextAlign), ReadText(barElement, "TextAlign")), enumBarTextAlign)
                 item.TimeBars.Add(bar)
             Next
 

@@ -38,6 +38,9 @@ Namespace System.Windows
         Public Event [Exit] As EventHandler
         Public Event UnhandledException As EventHandler(Of ApplicationUnhandledExceptionEventArgs)
 
+        ' The plug-in's size, which the host gives before Startup; the root visual fills it.
+        Public Property HostSize As Size
+
         Public Sub New()
             _current = Me
         End Sub

@@ -196,18 +196,29 @@ Namespace System.Windows
             End Set
         End Property
 
-        ''' <summary>The set width (no layout runs here); 0 when no width is set.</summary>
+        ''' <summary>
+        ''' The set width; without one, an element fills the element that holds it, and the root visual the
+        ''' plug-in (no other layout runs here). 0 outside the tree.
+        ''' </summary>
         Public ReadOnly Property ActualWidth As Double
             Get
-                Return If(Double.IsNaN(Width), 0, Width)
+                If Not Double.IsNaN(Width) Then Return Width
+                If TypeOf _parent Is FrameworkElement Then Return CType(_parent, FrameworkElement).ActualWidth
+                Return If(IsRootVisual(), Application.Current.HostSize.Width, 0)
             End Get
         End Property
 
         Public ReadOnly Property ActualHeight As Double
             Get
-                Return If(Double.IsNaN(Height), 0, Height)
+                If Not Double.IsNaN(Height) Then Return Height
+                If TypeOf _parent Is FrameworkElement Then Return CType(_parent, FrameworkElement).ActualHeight
+                Return If(IsRootVisual(), Application.Current.HostSize.Height, 0)
             End Get
         End Property
+
+        Private Function IsRootVisual() As Boolean
+            Return Application.Current IsNot Nothing AndAlso Application.Current.RootVisual Is Me
+        End Function
 
         Public ReadOnly Property Parent As DependencyObject
             Get

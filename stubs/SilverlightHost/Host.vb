@@ -37,6 +37,11 @@ Public Module Host
         {"017", "dbiScheduleSLTimeTypes"},
         {"018", "lorleNix"}}
 
+    ''' <summary>
+    ''' The plug-in's place on the web page, which it gives to every app's page.
+    ''' </summary>
+    Private ReadOnly PluginSize As New Size(1024, 768)
+
     Public Sub Main(ByVal args As String())
 
         If args.Length < 1 Then
@@ -60,8 +65,8 @@ Public Module Host
     End Sub
 
     ''' <summary>
-    ''' Loads the app's assembly, creates its App and raises Startup, as the plug-in does when the
-    ''' page opens. Startup sets RootVisual, which brings the page into the tree.
+    ''' Loads the app's assembly, creates its App, gives it the plug-in's size and raises Startup, as
+    ''' the plug-in does when the page opens. Startup sets RootVisual, which brings the page into the tree.
     ''' </summary>
     Public Function StartApp(ByVal name As String) As Application
 
@@ -89,6 +94,7 @@ Public Module Host
                        Catch ex As TargetInvocationException When ex.InnerException IsNot Nothing
                            ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
                        End Try
+                       app.HostSize = PluginSize
                        app.RaiseStartup()
                    End Sub)
         Return app

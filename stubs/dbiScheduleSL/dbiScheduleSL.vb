@@ -118,7 +118,8 @@ Namespace Dbi.SLControl.dbiSchedule
         Public Property ListWidth As Double = 200
         Public Property ListItemHeight As Double = 25
         Public Property HeaderHeight As Double = 40
-        ' Width of the visible schedule area; 0 shows the whole of Schedules(0).
+        ' Width of the visible schedule area; when it is not set, the area fills the control after the list
+        ' and a vertical scroll bar of 17.
         Public Property ScheduleAreaWidth As Double
         ' Pixels per hour (TimeType HourMinutes) or per day (other time types).
         Public Property TimeDistance As Double = 60
@@ -216,7 +217,8 @@ Namespace Dbi.SLControl.dbiSchedule
 
         Private ReadOnly Property VisibleEnd As Date
             Get
-                If ScheduleAreaWidth > 0 AndAlso TimeDistance > 0 Then Return VisibleStart.AddHours(ScheduleAreaWidth / TimeDistance * UnitHours)
+                Dim areaWidth As Double = If(ScheduleAreaWidth > 0, ScheduleAreaWidth, ActualWidth - AreaLeft - 17)
+                If areaWidth > 0 AndAlso TimeDistance > 0 Then Return VisibleStart.AddHours(areaWidth / TimeDistance * UnitHours)
                 If Schedules.Count = 0 Then Return VisibleStart
                 Return Schedules(0).End
             End Get
