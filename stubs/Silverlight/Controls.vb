@@ -59,7 +59,8 @@ Namespace System.Windows.Controls
         Protected Overrides Sub InsertItem(index As Integer, item As Object)
             MyBase.InsertItem(index, item)
             _owner.Attach(item)
-            _owner.OnItemsChanged()
+            _owner.Generate(index, item)
+            TryCast(_owner, Selector)?.OnItemsChanged()
         End Sub
 
         Protected Overrides Sub SetItem(index As Integer, item As Object)
@@ -67,14 +68,17 @@ Namespace System.Windows.Controls
             MyBase.SetItem(index, item)
             _owner.Detach(old)
             _owner.Attach(item)
-            _owner.OnItemsChanged()
+            _owner.Ungenerate(index)
+            _owner.Generate(index, item)
+            TryCast(_owner, Selector)?.OnItemsChanged()
         End Sub
 
         Protected Overrides Sub RemoveItem(index As Integer)
             Dim old As Object = Me(index)
             MyBase.RemoveItem(index)
             _owner.Detach(old)
-            _owner.OnItemsChanged()
+            _owner.Ungenerate(index)
+            TryCast(_owner, Selector)?.OnItemsChanged()
         End Sub
 
         Protected Overrides Sub ClearItems()
@@ -83,7 +87,8 @@ Namespace System.Windows.Controls
             For Each old In olds
                 _owner.Detach(old)
             Next
-            _owner.OnItemsChanged()
+            _owner.UngenerateAll()
+            TryCast(_owner, Selector)?.OnItemsChanged()
         End Sub
     End Class
 
@@ -372,23 +377,32 @@ Namespace System.Windows.Controls
                 Return _itemTemplate
             End Get
             Set(value As DataTemplate)
+                UngenerateAll()
                 _itemTemplate = value
-                OnItemsChanged()
+                For i = 0 To _items.Count - 1
+                    Generate(i, _items(i))
+                Next
             End Set
         End Property
 
-        ''' <summary>With an ItemTemplate, builds the template for each item, with the item as its DataContext.</summary>
-        Friend Overridable Sub OnItemsChanged()
-            For Each old In _generated
-                Detach(old)
-            Next
-            _generated.Clear()
+        ''' <summary>With an ItemTemplate, builds it for the item at that index, with the item as its DataContext.</summary>
+        Friend Sub Generate(index As Integer, item As Object)
             If _itemTemplate Is Nothing Then Return
-            For Each item In _items
-                Dim element = CType(_itemTemplate.LoadContent(), FrameworkElement)
-                element.DataContext = item
-                _generated.Add(element)
-                Attach(element)
+            Dim element = CType(_itemTemplate.LoadContent(), FrameworkElement)
+            element.DataContext = item
+            _generated.Insert(index, element)
+            Attach(element)
+        End Sub
+
+        Friend Sub Ungenerate(index As Integer)
+            If _itemTemplate Is Nothing Then Return
+            Detach(_generated(index))
+            _generated.RemoveAt(index)
+        End Sub
+
+        Friend Sub UngenerateAll()
+            For i = _generated.Count - 1 To 0 Step -1
+                Ungenerate(i)
             Next
         End Sub
 
@@ -605,8 +619,7 @@ Namespace System.Windows.Controls.Primitives
         End Sub
 
         ''' <summary>A removed selected item clears the selection; a moved one keeps it at its new index.</summary>
-        Friend Overrides Sub OnItemsChanged()
-            MyBase.OnItemsChanged()
+        Friend Sub OnItemsChanged()
             Dim item As Object = SelectedItem
             If item Is Nothing Then Return
             Dim index = Items.IndexOf(item)
