@@ -12,7 +12,14 @@ Public Class TimeBarFeaturesTests
         Dim page = Hosted("TimeBarFeatures")
         Dim schedule = Find(Of dbiScheduleSL)(page, "dbiScheduleSL1")
         Dim bar = schedule.Items(1).TimeBars(0)
-        Assert.Equal({Today, Today.AddMonths(1)}, {schedule.Schedules(0).Start, schedule.Schedules(0).End})
+        For Each name In {"dbiScheduleSL1", "dbiScheduleSL2", "dbiScheduleSL3", "dbiScheduleSL4"}
+            Dim tab = Find(Of dbiScheduleSL)(page, name)
+            Dim first = New Date(Today.Year, Today.Month, 1)
+            Assert.Equal({first, first.AddMonths(1)}, {tab.Schedules(0).Start, tab.Schedules(0).End})
+            Dim bars = tab.Items.SelectMany(Function(i) i.TimeBars).ToList()
+            Assert.NotEmpty(bars)
+            Assert.All(bars, Sub(b) Assert.True(b.Start >= first AndAlso b.End <= first.AddMonths(1), name & " " & b.Start))
+        Next
         Check(page, "radLoB")
         Assert.Equal(enumBarTextAlign.LiBL, bar.TextAlign)
         Check(page, "chkWordWrap")

@@ -19,8 +19,9 @@ Partial Public Class MainPage
 	''' </summary>
 	Public Sub New()
 
-		' Every Apply method dates its schedule from StartDate.
-		SampleData.StartDate = Today
+		' Every Apply method runs its schedule for one month from StartDate and places its bars on
+		' days of StartDate's month, so the month starts on its first day.
+		SampleData.StartDate = New Date(Today.Year, Today.Month, 1)
 		InitializeComponent()
 
 	End Sub
