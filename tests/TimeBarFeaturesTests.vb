@@ -12,9 +12,9 @@ Public Class TimeBarFeaturesTests
         Dim page = Hosted("TimeBarFeatures")
         Dim schedule = Find(Of dbiScheduleSL)(page, "dbiScheduleSL1")
         Dim bar = schedule.Items(1).TimeBars(0)
+        Dim first = New Date(Today.Year, Today.Month, 1)
         For Each name In {"dbiScheduleSL1", "dbiScheduleSL2", "dbiScheduleSL3", "dbiScheduleSL4"}
             Dim tab = Find(Of dbiScheduleSL)(page, name)
-            Dim first = New Date(Today.Year, Today.Month, 1)
             Assert.Equal({first, first.AddMonths(1)}, {tab.Schedules(0).Start, tab.Schedules(0).End})
             Dim bars = tab.Items.SelectMany(Function(i) i.TimeBars).ToList()
             Assert.NotEmpty(bars)
