@@ -38,15 +38,12 @@ Public Class DemoBrowserTests
         Dim mvvm = Hosted("MVVM")
         Dim escaped As ApplicationUnhandledExceptionEventArgs = Nothing
         AddHandler Application.Current.UnhandledException, Sub(s, e) escaped = e
-        For i = 1 To 5
-            Find(Of Button)(mvvm, "buttonRemoveResource").RaiseClick()
-        Next
-        SilverlightHost.Host.UserAction(Sub() Find(Of Button)(mvvm, "buttonAddSubResource").RaiseClick())
+        SilverlightHost.Host.UserAction(Sub() Throw New InvalidOperationException("A handler failed."))
         Assert.True(escaped.Handled)
         Dim script = Assert.Single(HtmlWindow.Evaluated)
-        Assert.StartsWith("throw new Error(""Unhandled Error in Silverlight Application " & escaped.ExceptionObject.Message, script)
+        Assert.StartsWith("throw new Error(""Unhandled Error in Silverlight Application A handler failed.", script)
         Find(Of Button)(mvvm, "buttonAddResource").RaiseClick()
-        Assert.Single(Find(Of Dbi.SLControl.dbiSchedule.dbiScheduleSL)(mvvm, "dbiScheduleSL1").Items)
+        Assert.Equal("New Resource", Find(Of Dbi.SLControl.dbiSchedule.dbiScheduleSL)(mvvm, "dbiScheduleSL1").Items(0).Cells(0).Text)
     End Sub
 
 End Class

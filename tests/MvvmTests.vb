@@ -8,12 +8,14 @@ Public Class MvvmTests
 
     <Fact>
     Public Sub StartBindsTheViewModelToTheControl()
+        ' A second start builds a second view model, which must fill collections of its own.
+        Start("009")
         Dim page = Start("009")
         Dim schedule = Find(Of dbiScheduleSL)(page, "dbiScheduleSL1")
         Assert.Equal("Resource 5", schedule.Items.Last().Cells(0).Text)
         Assert.Equal(5, schedule.Items.Count)
         Assert.All(schedule.Items, Sub(r) Assert.Equal(3, r.Items.Count))
-        Assert.Equal("Hours Committed", schedule.Columns(1).Text)
+        Assert.Equal({"Description", "Hours Committed"}, schedule.Columns.Select(Function(c) c.Text))
         Assert.Equal({1, 2, 3, 4, 5}, schedule.Schedules.Select(Function(s) CInt(s.Start.DayOfWeek)))
         Assert.Equal(schedule.Schedules.Select(Function(s) s.Start.AddHours(12)), schedule.CustomAreas.Where(Function(a) a.DeadZone).Select(Function(a) a.Start))
     End Sub
@@ -42,6 +44,11 @@ Public Class MvvmTests
         Assert.All(schedule.Schedules, Sub(s) Assert.Equal(s.Start.AddHours(14), s.GuideLines.Single().LineTime))
         Click(page, "buttonRemoveGuideLine")
         Assert.All(schedule.Schedules, Sub(s) Assert.Empty(s.GuideLines))
+        For i = 1 To 5
+            Click(page, "buttonRemoveResource")
+        Next
+        Click(page, "buttonAddSubResource")
+        Assert.Empty(schedule.Items)
     End Sub
 
     <Fact>
@@ -61,7 +68,7 @@ Public Class MvvmTests
         Assert.Equal("0.75", r2.Cells(1).Text)
         Dim tuesday = schedule.Schedules(1).Start
         schedule.UserInsertTimeBar(r2.Items(2), tuesday.AddHours(8), tuesday.AddHours(9))
-        Assert.Equal("1.00", r2.Cells(1).Text)
+        Assert.Equal("0.75", r2.Cells(1).Text)
         Dim days = Find(Of ComboBox)(page, "comboBoxDayOfWeek")
         days.SelectedIndex = 1
         Assert.Equal("0.00", r1.Cells(1).Text)

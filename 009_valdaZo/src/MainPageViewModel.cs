@@ -20,8 +20,8 @@ namespace valdaZo
     {
         #region Dependency Properties
         /// <summary>
-        /// Each collection property gets a fresh default instance and the same change callback,
-        /// which SchedulePropertyChanged sorts out by comparing e.Property.
+        /// Each collection property gets a default instance, shared by every view model, and the
+        /// same change callback, which SchedulePropertyChanged sorts out by comparing e.Property.
         /// </summary>
         public static readonly DependencyProperty ScheduleItemsProperty = DependencyProperty.Register("ScheduleItems", typeof(dbiListItemCollection), typeof(MainPageViewModel), new PropertyMetadata(new dbiListItemCollection(), SchedulePropertyChanged));
         public static readonly DependencyProperty SchedulesProperty = DependencyProperty.Register("Schedules", typeof(dbiScheduleObjectCollection), typeof(MainPageViewModel), new PropertyMetadata(new dbiScheduleObjectCollection(), SchedulePropertyChanged));
@@ -48,9 +48,13 @@ namespace valdaZo
         /// </summary>
         public MainPageViewModel()
         {
-            // Replaces the default instance, so the change callback fires and raises
-            // PropertyChanged for ScheduleItems.
+            // Replaces the shared default instances, so each view model fills its own collections
+            // and the change callback raises PropertyChanged for each.
             ScheduleItems = new dbiListItemCollection();
+            Schedules = new dbiScheduleObjectCollection();
+            ListColumns = new dbiColumnItemCollection();
+            CustomAreas = new dbiCustomAreaCollection();
+            Links = new dbiLinkItemCollection();
             LoadListColumns();
             LoadScheduleObjects();
 
@@ -156,13 +160,13 @@ namespace valdaZo
             _timeBarCountr++;
             e.TimeBarItem.Text = "TimeBar " + _timeBarCountr.ToString();
             // Bars sit on sub-resource rows, so Parent is the resource row whose total cell is
-            // refreshed for the bar's start date.
-            updateHoursCommitted(e.ListItem.Parent, e.TimeBarItem.Start.Date);
+            // refreshed for the selected day.
+            updateHoursCommitted(e.ListItem.Parent, this.Schedules[this.SelectedSchedule].Start.Date);
         }
 
         public void AfterTimeBarSized(object sender, AfterTimeBarSizedEventArgs e)
         {
-            updateHoursCommitted(e.ListItem.Parent, e.TimeBarItem.Start.Date);
+            updateHoursCommitted(e.ListItem.Parent, this.Schedules[this.SelectedSchedule].Start.Date);
         }
 
         public void AfterTimeBarMoved(object sender, AfterTimeBarMovedEventArgs e)
@@ -171,14 +175,14 @@ namespace valdaZo
             // re-totalled; a move with no target row updates nothing.
             if (e.ListItemTo != null)
             {
-                updateHoursCommitted(e.ListItemFrom.Parent, e.TimeBarItem.Start.Date);
-                updateHoursCommitted(e.ListItemTo.Parent, e.TimeBarItem.Start.Date);
+                updateHoursCommitted(e.ListItemFrom.Parent, this.Schedules[this.SelectedSchedule].Start.Date);
+                updateHoursCommitted(e.ListItemTo.Parent, this.Schedules[this.SelectedSchedule].Start.Date);
             }
         }
 
         public void AfterTimeBarRemoved(object sender, AfterTimeBarRemovedEventArgs e)
         {
-            // The date comes from the currently selected schedule, not from the removed bar.
+            // As for the other bar edits, the date comes from the currently selected schedule.
             updateHoursCommitted(e.ListItem.Parent, this.Schedules[this.SelectedSchedule].Start.Date);
         }
 

@@ -64,7 +64,7 @@ Namespace System.Windows
     End Class
 
     Public Class DependencyProperty
-        ' Registered properties by owner type and name; a later registration of the same name replaces the earlier one.
+        ' Registered properties by owner type and name; registering a name twice for one owner throws, as in Silverlight.
         Private Shared ReadOnly Registered As New Dictionary(Of Type, Dictionary(Of String, DependencyProperty))
 
         Private ReadOnly _name As String
@@ -120,6 +120,7 @@ Namespace System.Windows
                     byName = New Dictionary(Of String, DependencyProperty)
                     Registered.Add(ownerType, byName)
                 End If
+                If byName.ContainsKey(name) Then Throw New ArgumentException("The property " & name & " is already registered on " & ownerType.Name & ".")
                 byName(name) = dp
             End SyncLock
             Return dp

@@ -11,9 +11,9 @@ Imports System.Windows.Data
 Namespace valdaZo.valdaZo
 ''' <summary>
 ''' View model for the scheduling screen. Each bindable collection is a dependency property whose
-''' identifier is stored on the instance, so the constructor must register every identifier before
-''' any getter or setter runs. Time-bar and combo handlers keep each resource's Hours Committed cell
-''' in step with the day shown.
+''' identifier is shared by every instance, so the first constructor must register every
+''' identifier before any getter or setter runs. Time-bar and combo handlers keep each resource's
+''' Hours Committed cell in step with the day shown.
 ''' </summary>
 Public Class MainPageViewModel
     Inherits DependencyObject
@@ -34,10 +34,10 @@ Public Class MainPageViewModel
 
 
     ''' <summary>
-    ''' Holds the identifier returned by DependencyProperty.Register in the constructor. It stays
-    ''' Nothing until then, so ScheduleItems cannot be read or written earlier.
+    ''' Holds the identifier returned by DependencyProperty.Register in the first constructor. It
+    ''' stays Nothing until then, so ScheduleItems cannot be read or written earlier.
     ''' </summary>
-    Public Property ScheduleItemsProperty As DependencyProperty
+    Public Shared Property ScheduleItemsProperty As DependencyProperty
 
     Public Property Schedules() As dbiSchedule.dbiScheduleObjectCollection
         Get
@@ -48,7 +48,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Property SchedulesProperty As Object
+    Public Shared Property SchedulesProperty As Object
 
 
     Public Property ListColumns() As dbiSchedule.dbiColumnItemCollection
@@ -61,7 +61,7 @@ Public Class MainPageViewModel
     End Property
 
 
-    Public Property ListColumnsProperty As Object
+    Public Shared Property ListColumnsProperty As Object
 
 
     Public Property CustomAreas() As dbiSchedule.dbiCustomAreaCollection
@@ -73,7 +73,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Property CustomAreasProperty As Object
+    Public Shared Property CustomAreasProperty As Object
 
 
     Public Property Links() As dbiSchedule.dbiLinkItemCollection
@@ -85,10 +85,10 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Property LinksProperty As Object
+    Public Shared Property LinksProperty As Object
 
     ''' <summary>
-    ''' Index into Schedules, 0 to 4, for Monday to Friday. AfterTimeBarRemoved and the combo
+    ''' Index into Schedules, 0 to 4, for Monday to Friday. The time-bar handlers and the combo
     ''' handler use it to pick the day whose hours are totalled.
     ''' </summary>
     Public Property SelectedSchedule() As Integer
@@ -100,7 +100,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Property SelectedScheduleProperty As Object
+    Public Shared Property SelectedScheduleProperty As Object
 
 
     ''' <summary>
@@ -116,7 +116,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Property ComboDOWSelectedIndexProperty As Object
+    Public Shared Property ComboDOWSelectedIndexProperty As Object
 
 
     ''' <summary>
@@ -136,17 +136,17 @@ Public Class MainPageViewModel
 
     ''' <summary>
     ''' Change callback shared by every registered property. It finds which one changed by comparing
-    ''' e.Property by reference with this instance's stored identifiers, then raises PropertyChanged
+    ''' e.Property by reference with the stored identifiers, then raises PropertyChanged
     ''' with a matching name.
     ''' </summary>
-    Private Sub SchedulePropertyChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+    Private Shared Sub SchedulePropertyChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
         Dim mpvm = CType(d, MainPageViewModel)
         If e.Property Is mpvm.ScheduleItemsProperty Then
             mpvm.NotifyPropertyChanged("ScheduleItems")
         End If
 
         If e.Property Is mpvm.SchedulesProperty Then
-            mpvm.NotifyPropertyChanged("Schedule")
+            mpvm.NotifyPropertyChanged("Schedules")
         End If
 
         If e.Property Is mpvm.ListColumnsProperty Then
@@ -173,32 +173,38 @@ Public Class MainPageViewModel
 
     Public Sub New()
         ' Registration must come first: the Load calls below reach these properties through
-        ' GetValue and SetValue, which need the identifiers set.
-        ScheduleItemsProperty = DependencyProperty.Register("ScheduleItems", GetType(dbiSchedule.dbiListItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiListItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-        Dim obj As Object = DependencyProperty.Register("Schedules", GetType(dbiSchedule.dbiScheduleObjectCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiScheduleObjectCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-        SchedulesProperty = obj
+        ' GetValue and SetValue, which need the identifiers set. A name registers once per type,
+        ' so later instances use the identifiers of the first.
+        If ScheduleItemsProperty Is Nothing Then
+            ScheduleItemsProperty = DependencyProperty.Register("ScheduleItems", GetType(dbiSchedule.dbiListItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiListItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
+            Dim obj As Object = DependencyProperty.Register("Schedules", GetType(dbiSchedule.dbiScheduleObjectCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiScheduleObjectCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
+            SchedulesProperty = obj
 
-        obj = DependencyProperty.Register("ListColumns", GetType(dbiSchedule.dbiColumnItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiColumnItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-        ListColumnsProperty = obj
+            obj = DependencyProperty.Register("ListColumns", GetType(dbiSchedule.dbiColumnItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiColumnItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
+            ListColumnsProperty = obj
 
-        obj = DependencyProperty.Register("CustomAreas", GetType(dbiSchedule.dbiCustomAreaCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiCustomAreaCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-        CustomAreasProperty = obj
+            obj = DependencyProperty.Register("CustomAreas", GetType(dbiSchedule.dbiCustomAreaCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiCustomAreaCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
+            CustomAreasProperty = obj
 
-        obj = DependencyProperty.Register("Links", GetType(dbiSchedule.dbiLinkItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiLinkItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-        LinksProperty = obj
+            obj = DependencyProperty.Register("Links", GetType(dbiSchedule.dbiLinkItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiLinkItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
+            LinksProperty = obj
 
-        ' Integer properties default to 0, so SelectedSchedule and ComboDOWSelectedIndex both
-        ' start on Monday.
-        obj = DependencyProperty.Register("SelectedSchedule", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-        SelectedScheduleProperty = obj
+            ' Integer properties default to 0, so SelectedSchedule and ComboDOWSelectedIndex both
+            ' start on Monday.
+            obj = DependencyProperty.Register("SelectedSchedule", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
+            SelectedScheduleProperty = obj
 
-        obj = DependencyProperty.Register("ComboDOWSelectedIndex", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-        ComboDOWSelectedIndexProperty = obj
+            obj = DependencyProperty.Register("ComboDOWSelectedIndex", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
+            ComboDOWSelectedIndexProperty = obj
+        End If
 
-
-        ' ScheduleItems gets its own local collection. The other collections stay as the metadata
-        ' defaults, and the Load methods fill them in place.
+        ' Each collection gets its own local instance: the metadata defaults are shared by every
+        ' instance, and the Load methods fill these in place.
         ScheduleItems = New dbiSchedule.dbiListItemCollection
+        Schedules = New dbiSchedule.dbiScheduleObjectCollection
+        ListColumns = New dbiSchedule.dbiColumnItemCollection
+        CustomAreas = New dbiSchedule.dbiCustomAreaCollection
+        Links = New dbiSchedule.dbiLinkItemCollection
         Me.LoadListColumns()
         ' Schedules must be filled before LoadCustomAreas, which places one dead zone per
         ' schedule.
@@ -217,26 +223,26 @@ Public Class MainPageViewModel
         _timeBarCountr += 1
         e.TimeBarItem.Text = "TimeBar " & _timeBarCountr.ToString
         ' e.ListItem is the row that received the bar. Its Parent is the resource row whose
-        ' sub-resource bars are summed for the bar's own day.
-        updateHoursCommitted(e.ListItem.Parent, e.TimeBarItem.Start.Date)
+        ' sub-resource bars are summed for the day selected in the combo.
+        updateHoursCommitted(e.ListItem.Parent, Me.Schedules(Me.SelectedSchedule).Start.Date)
     End Sub
 
     Public Sub AfterTimeBarSized(sender As Object, e As AfterTimeBarSizedEventArgs)
-        updateHoursCommitted(e.ListItem.Parent, e.TimeBarItem.Start.Date)
+        updateHoursCommitted(e.ListItem.Parent, Me.Schedules(Me.SelectedSchedule).Start.Date)
     End Sub
 
     Public Sub AfterTimeBarMoved(sender As Object, e As AfterTimeBarMovedEventArgs)
-        ' Both the source and destination resources are recalculated, using the bar's new start
-        ' date. If ListItemTo is Nothing, no total changes.
+        ' Both the source and destination resources are recalculated for the selected day. If
+        ' ListItemTo is Nothing, no total changes.
         If e.ListItemTo IsNot Nothing Then
-            updateHoursCommitted(e.ListItemFrom.Parent, e.TimeBarItem.Start.Date)
-            updateHoursCommitted(e.ListItemTo.Parent, e.TimeBarItem.Start.Date)
+            updateHoursCommitted(e.ListItemFrom.Parent, Me.Schedules(Me.SelectedSchedule).Start.Date)
+            updateHoursCommitted(e.ListItemTo.Parent, Me.Schedules(Me.SelectedSchedule).Start.Date)
         End If
     End Sub
 
     Public Sub AfterTimeBarRemoved(sender As Object, e As AfterTimeBarRemovedEventArgs)
-        ' The removed bar's own date is not used here. The total is recomputed for the day of the
-        ' schedule currently selected.
+        ' As for the other bar edits, the total is recomputed for the day of the schedule currently
+        ' selected.
         updateHoursCommitted(e.ListItem.Parent, Me.Schedules(Me.SelectedSchedule).Start.Date)
     End Sub
 
@@ -285,13 +291,14 @@ Public Class MainPageViewModel
     ''' Adds a sub-resource to the ViewModel
     ''' </summary>
     Public Sub AddSubResource(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        ' Unlike the other handlers, this one needs at least one top-level resource, because it
-        ' indexes ScheduleItems(0) without checking Count.
-        Dim workItem As dbiSchedule.dbiListItem = Me.ScheduleItems(0)
-        Dim newItm As New dbiSchedule.dbiListItem("New Sub-Resource")
-        workItem.Items.Add(newItm)
-        ' Expands the parent so the new child row shows right away.
-        workItem.Expand()
+        ' Like the other handlers, this one does nothing when there is no top-level resource.
+        If Me.ScheduleItems.Count > 0 Then
+            Dim workItem As dbiSchedule.dbiListItem = Me.ScheduleItems(0)
+            Dim newItm As New dbiSchedule.dbiListItem("New Sub-Resource")
+            workItem.Items.Add(newItm)
+            ' Expands the parent so the new child row shows right away.
+            workItem.Expand()
+        End If
     End Sub
 
     ''' <summary>
