@@ -103,6 +103,8 @@ Partial Public Class MainPage
 
         '' select the resource dictionaries for the desired theme:
         DbiScheduleSL1.Resources.Clear()
+        ' Clear leaves the merged dictionaries, so the previous theme is taken out here.
+        DbiScheduleSL1.Resources.MergedDictionaries.Clear()
         ' This handler runs for the constructor's initial selection as well as for each later
         ' choice the user makes.
         Dim newTheme As New ResourceDictionary

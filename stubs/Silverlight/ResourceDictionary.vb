@@ -44,11 +44,10 @@ Namespace System.Windows
         End Function
 
         ''' <summary>
-        ''' Drops the entries and the merged dictionaries.
+        ''' Drops the entries; the merged dictionaries stay, as in Silverlight.
         ''' </summary>
         Public Sub Clear()
             _entries.Clear()
-            MergedDictionaries.Clear()
         End Sub
 
         Public ReadOnly Property Keys As ICollection(Of Object)
