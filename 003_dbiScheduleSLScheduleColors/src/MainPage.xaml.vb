@@ -177,7 +177,7 @@ Partial Public Class MainPage
         Dim dte As DateTime = DateTime.Now()
         ' Rebuilding with zero hours, minutes and seconds truncates the current time to midnight,
         ' so every offset below is measured from the start of today.
-        dte = New DateTime(dte.Year, DateTime.Now.Month, DateTime.Now.Day, 0, 0, 0)
+        dte = New DateTime(dte.Year, dte.Month, dte.Day, 0, 0, 0)
         Dim ca As Dbi.SLControl.dbiSchedule.dbiCustomArea
 
         ca = New Dbi.SLControl.dbiSchedule.dbiCustomArea(dte.AddDays(2), dte.AddDays(3), dbiScheduleSL1.CustomBrush(Colors.Red, Color.FromArgb(40, 255, 255, 0), Dbi.SLControl.dbiSchedule.enumBrushType.RightDiagonal))
