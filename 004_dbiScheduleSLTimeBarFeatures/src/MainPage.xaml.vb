@@ -19,8 +19,8 @@ Partial Public Class MainPage
 	''' </summary>
 	Public Sub New()
 
-		' Every Apply method runs its schedule for one month from StartDate and places its bars on
-		' days of StartDate's month, so the month starts on its first day.
+		' Every Apply method runs its schedule for one month from StartDate, so the tabs show
+		' this month from its first day.
 		SampleData.StartDate = New Date(Today.Year, Today.Month, 1)
 		InitializeComponent()
 
@@ -97,9 +97,9 @@ Partial Public Class MainPage
 
 		' Use the gradient on a row
 		If dbiScheduleSL3.Items.Count >= 5 Then
-			' Items(4) is the fifth row. Its first bar gets the brush only when that row holds at
-			' least two bars; otherwise the row is left unchanged.
-			If dbiScheduleSL3.Items(4).TimeBars.Count >= 2 Then
+			' Items(4) is the fifth row. Its first bar gets the brush when that row holds a bar;
+			' otherwise the row is left unchanged.
+			If dbiScheduleSL3.Items(4).TimeBars.Count >= 1 Then
 
 				dbiScheduleSL3.Items(4).TimeBars(0).Background = oGradBr
 

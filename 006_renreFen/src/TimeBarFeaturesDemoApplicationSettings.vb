@@ -20,17 +20,17 @@ Public Class TimeBarFeaturesDemoApplicationSettings
 
             'Add a schedule item for a simple time bar on the 2nd item
             Dim myTimeBarItem As New dbiTimeBarItem
-            ' Only the year and month of StartDate are used here. For a StartDate of 15 March, the
-            ' schedule spans 15 March to 15 April, and this bar runs from 7 to 10 March.
-            myTimeBarItem.Start = New Date(StartDate.Year, StartDate.Month, 7)
-            myTimeBarItem.End = New Date(StartDate.Year, StartDate.Month, 10)
+            ' Days count from StartDate as day 1. For a StartDate of 15 March, the schedule spans
+            ' 15 March to 15 April, and this bar runs from 21 to 24 March.
+            myTimeBarItem.Start = StartDate.AddDays(6)
+            myTimeBarItem.End = StartDate.AddDays(9)
             myTimeBarItem.Text = "This is the main text"
             dbiScheduleToLoad.Items(1).TimeBars.Add(myTimeBarItem)
 
             'Add a schedule item for a time bar to demonstrate the text into view feature on the 4th item
             myTimeBarItem = New dbiTimeBarItem
-            myTimeBarItem.Start = New Date(StartDate.Year, StartDate.Month, 2)
-            myTimeBarItem.End = New Date(StartDate.Year, StartDate.Month, 7)
+            myTimeBarItem.Start = StartDate.AddDays(1)
+            myTimeBarItem.End = StartDate.AddDays(6)
             myTimeBarItem.Text = "This is for the text into view demo"
             dbiScheduleToLoad.Items(3).TimeBars.Add(myTimeBarItem)
 
@@ -50,14 +50,14 @@ Public Class TimeBarFeaturesDemoApplicationSettings
             If dbiScheduleToLoad.Items.Count > 3 Then
                 'Add a schedule item for a simple time bar on the 1st item
                 Dim myTimeBarItem As New dbiTimeBarItem
-                myTimeBarItem.Start = New Date(StartDate.Year, StartDate.Month, 3)
-                myTimeBarItem.End = New Date(StartDate.Year, StartDate.Month, 5)
+                myTimeBarItem.Start = StartDate.AddDays(2)
+                myTimeBarItem.End = StartDate.AddDays(4)
                 dbiScheduleToLoad.Items(0).TimeBars.Add(myTimeBarItem)
 
                 'Add a schedule item for a time bar on the 3rd item
                 myTimeBarItem = New dbiTimeBarItem
-                myTimeBarItem.Start = New Date(StartDate.Year, StartDate.Month, 8)
-                myTimeBarItem.End = New Date(StartDate.Year, StartDate.Month, 10)
+                myTimeBarItem.Start = StartDate.AddDays(7)
+                myTimeBarItem.End = StartDate.AddDays(9)
                 dbiScheduleToLoad.Items(2).TimeBars.Add(myTimeBarItem)
 
                 'Add a schedule item to link
@@ -127,11 +127,11 @@ Public Class TimeBarFeaturesDemoApplicationSettings
             If dbiScheduleToLoad.Items.Count > 1 Then
                 ' If item 1 has fewer than two bars, they are left unchanged.
                 If dbiScheduleToLoad.Items(1).TimeBars.Count >= 2 Then
-                    dbiScheduleToLoad.Items(1).TimeBars.Item(0).Start = New Date(StartDate.Year, StartDate.Month, 3)
-                    dbiScheduleToLoad.Items(1).TimeBars.Item(0).End = New Date(StartDate.Year, StartDate.Month, 8)
+                    dbiScheduleToLoad.Items(1).TimeBars.Item(0).Start = StartDate.AddDays(2)
+                    dbiScheduleToLoad.Items(1).TimeBars.Item(0).End = StartDate.AddDays(7)
 
-                    dbiScheduleToLoad.Items(1).TimeBars.Item(1).Start = New Date(StartDate.Year, StartDate.Month, 5)
-                    dbiScheduleToLoad.Items(1).TimeBars.Item(1).End = New Date(StartDate.Year, StartDate.Month, 10)
+                    dbiScheduleToLoad.Items(1).TimeBars.Item(1).Start = StartDate.AddDays(4)
+                    dbiScheduleToLoad.Items(1).TimeBars.Item(1).End = StartDate.AddDays(9)
                 End If
             End If
 
