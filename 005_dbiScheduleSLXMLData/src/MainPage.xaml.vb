@@ -69,7 +69,8 @@ Partial Class MainPage
             ' When a range is selected, the second entry of SelectedDates drives the schedule
             ' instead of SelectedDate.
             setScheduleObject(Calendar1.SelectedDates.Item(1))
-        Else
+        ElseIf Calendar1.SelectedDate.HasValue Then
+            ' A cleared selection keeps the schedule as it is.
             setScheduleObject(Calendar1.SelectedDate)
         End If
 
