@@ -273,9 +273,7 @@ namespace valdaZo
                     foreach (dbiScheduleObject soBuffer in this.Schedules)
                     {
                         dbiScheduleNote note = new dbiScheduleNote();
-                        // Rebuilding from Ticks gives a DateTime with the same instant, here Start
-                        // plus six hours.
-                        note.NoteTime = new DateTime(soBuffer.Start.AddHours(6.0).Ticks);
+                        note.NoteTime = soBuffer.Start.AddHours(6.0);
                         note.Text = "New Note " + soBuffer.Start.DayOfWeek.ToString();
                         note.Locked = false;
                         this.ScheduleItems[0].Notes.Add(note);
@@ -314,7 +312,7 @@ namespace valdaZo
             foreach (dbiScheduleObject so in this.Schedules)
             {
                 dbiGuideLine gl = new dbiGuideLine();
-                gl.LineTime = new DateTime(so.Start.AddHours(14.0).Ticks);
+                gl.LineTime = so.Start.AddHours(14.0);
                 so.GuideLines.Add(gl);
             }
 
@@ -494,8 +492,7 @@ namespace valdaZo
                     // toward its start day.
                     if (tbi.Start.Date == dateOfScheduleObject)
                     {
-                        TimeSpan ts = new TimeSpan(tbi.End.Ticks - tbi.Start.Ticks);
-                        totalMins += ts.TotalMinutes;
+                        totalMins += (tbi.End - tbi.Start).TotalMinutes;
                     }
                 }
             }

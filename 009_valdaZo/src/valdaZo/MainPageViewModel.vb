@@ -48,7 +48,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Shared Property SchedulesProperty As Object
+    Public Shared Property SchedulesProperty As DependencyProperty
 
 
     Public Property ListColumns() As dbiSchedule.dbiColumnItemCollection
@@ -61,7 +61,7 @@ Public Class MainPageViewModel
     End Property
 
 
-    Public Shared Property ListColumnsProperty As Object
+    Public Shared Property ListColumnsProperty As DependencyProperty
 
 
     Public Property CustomAreas() As dbiSchedule.dbiCustomAreaCollection
@@ -73,7 +73,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Shared Property CustomAreasProperty As Object
+    Public Shared Property CustomAreasProperty As DependencyProperty
 
 
     Public Property Links() As dbiSchedule.dbiLinkItemCollection
@@ -85,7 +85,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Shared Property LinksProperty As Object
+    Public Shared Property LinksProperty As DependencyProperty
 
     ''' <summary>
     ''' Index into Schedules, 0 to 4, for Monday to Friday. The time-bar handlers and the combo
@@ -100,7 +100,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Shared Property SelectedScheduleProperty As Object
+    Public Shared Property SelectedScheduleProperty As DependencyProperty
 
 
     ''' <summary>
@@ -116,7 +116,7 @@ Public Class MainPageViewModel
         End Set
     End Property
 
-    Public Shared Property ComboDOWSelectedIndexProperty As Object
+    Public Shared Property ComboDOWSelectedIndexProperty As DependencyProperty
 
 
     ''' <summary>
@@ -177,25 +177,19 @@ Public Class MainPageViewModel
         ' so later instances use the identifiers of the first.
         If ScheduleItemsProperty Is Nothing Then
             ScheduleItemsProperty = DependencyProperty.Register("ScheduleItems", GetType(dbiSchedule.dbiListItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiListItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-            Dim obj As Object = DependencyProperty.Register("Schedules", GetType(dbiSchedule.dbiScheduleObjectCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiScheduleObjectCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-            SchedulesProperty = obj
+            SchedulesProperty = DependencyProperty.Register("Schedules", GetType(dbiSchedule.dbiScheduleObjectCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiScheduleObjectCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
 
-            obj = DependencyProperty.Register("ListColumns", GetType(dbiSchedule.dbiColumnItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiColumnItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-            ListColumnsProperty = obj
+            ListColumnsProperty = DependencyProperty.Register("ListColumns", GetType(dbiSchedule.dbiColumnItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiColumnItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
 
-            obj = DependencyProperty.Register("CustomAreas", GetType(dbiSchedule.dbiCustomAreaCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiCustomAreaCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-            CustomAreasProperty = obj
+            CustomAreasProperty = DependencyProperty.Register("CustomAreas", GetType(dbiSchedule.dbiCustomAreaCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiCustomAreaCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
 
-            obj = DependencyProperty.Register("Links", GetType(dbiSchedule.dbiLinkItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiLinkItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-            LinksProperty = obj
+            LinksProperty = DependencyProperty.Register("Links", GetType(dbiSchedule.dbiLinkItemCollection), GetType(MainPageViewModel), New PropertyMetadata(New dbiSchedule.dbiLinkItemCollection(), New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
 
             ' Integer properties default to 0, so SelectedSchedule and ComboDOWSelectedIndex both
             ' start on Monday.
-            obj = DependencyProperty.Register("SelectedSchedule", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-            SelectedScheduleProperty = obj
+            SelectedScheduleProperty = DependencyProperty.Register("SelectedSchedule", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
 
-            obj = DependencyProperty.Register("ComboDOWSelectedIndex", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
-            ComboDOWSelectedIndexProperty = obj
+            ComboDOWSelectedIndexProperty = DependencyProperty.Register("ComboDOWSelectedIndex", GetType(Integer), GetType(MainPageViewModel), New PropertyMetadata(0, New PropertyChangedCallback(AddressOf SchedulePropertyChanged)))
         End If
 
         ' Each collection gets its own local instance: the metadata defaults are shared by every
@@ -326,8 +320,7 @@ Public Class MainPageViewModel
                     ' Schedules start at midnight, so adding 6 hours places each note at 06:00 on
                     ' its day. For example, a Tuesday schedule gives a note at Tuesday 06:00 with
                     ' text "New Note Tuesday".
-                    Dim noteDate As DateTime = New DateTime(sch.Start.AddHours(6).Ticks)
-                    note1.NoteTime = noteDate
+                    note1.NoteTime = sch.Start.AddHours(6)
                     note1.Text = "New Note " & sch.Start.DayOfWeek.ToString
                     note1.Locked = False
                     Me.ScheduleItems(0).Notes.Add(note1)
@@ -361,8 +354,7 @@ Public Class MainPageViewModel
         ' adds another line at the same time.
         For Each sch As dbiSchedule.dbiScheduleObject In Me.Schedules
             Dim gl As New dbiSchedule.dbiGuideLine
-            Dim glDate As DateTime = New DateTime(sch.Start.AddHours(14).Ticks)
-            gl.LineTime = glDate
+            gl.LineTime = sch.Start.AddHours(14)
             sch.GuideLines.Add(gl)
         Next
     End Sub
@@ -372,7 +364,6 @@ Public Class MainPageViewModel
     ''' </summary>
     Public Sub RemoveGuideline(ByVal sender As Object, ByVal e As RoutedEventArgs)
         For Each sch As dbiSchedule.dbiScheduleObject In Me.Schedules
-            Dim gl As New dbiSchedule.dbiGuideLine
             ' Clears every guideline on every day, including stacked duplicates from repeated
             ' AddGuideline clicks.
             sch.GuideLines.Clear()
@@ -530,10 +521,8 @@ Public Class MainPageViewModel
                 ' Only bars that start on the given day are counted. Callers pass a value from
                 ' .Date, so both sides are midnight values.
                 If titem.Start.Date = dateOfScheduleObject Then
-                    ' Duration comes from the tick difference. For example, a 09:00 to 10:30 bar
-                    ' adds 90 minutes.
-                    Dim ts As TimeSpan = New TimeSpan(titem.End.Ticks - titem.Start.Ticks)
-                    sum = sum + ts.TotalMinutes
+                    ' For example, a 09:00 to 10:30 bar adds 90 minutes.
+                    sum = sum + (titem.End - titem.Start).TotalMinutes
                 End If
             Next
         Next
