@@ -129,13 +129,13 @@ Partial Public Class MainPage
     ElseIf TimeBarsUnderMouse.Count < 1 AndAlso LI IsNot Nothing Then
 
       ' Generate a New Note
-      Dim C As New dbiScheduleNote("", ActiveTime)
+      Dim NewNote As New dbiScheduleNote("", ActiveTime)
 
       ' Set the default note image to stop sign
-      C.ImageIndex = 4
+      NewNote.ImageIndex = 4
 
       ' Construct Note Specific Menu
-      Me.BuildNewNoteContextMenu(C, LI)
+      Me.BuildNewNoteContextMenu(NewNote, LI)
 
     End If
 
@@ -218,7 +218,7 @@ Partial Public Class MainPage
 
         ' Since this is just a demo application we will remove the note from the 
         ' control, but not from the underlying dasta table again...
-        Dim LI As New dbiListItem
+        Dim LI As dbiListItem
         ' Assign the Event Column to work with
         LI = DirectCast(Me.ScheduleContextMenu.Tag.tag, dbiListItem)
         ' Remove the note from the List Item
