@@ -41,12 +41,12 @@ Partial Public Class MainPage
             If e.ListItem.Parent Is dbiScheduleSL1.Items(1) Then
                 If e.BarRect.Width > 0 Then
                     Dim el As New Shapes.Ellipse
-                    Dim StackPanel1 As New Canvas
-                    StackPanel1.Width = e.BarRect.Width
-                    StackPanel1.Height = e.BarRect.Height
+                    Dim MarkerCanvas As New Canvas
+                    MarkerCanvas.Width = e.BarRect.Width
+                    MarkerCanvas.Height = e.BarRect.Height
                     ' Alpha 0 makes the container fully transparent, so only the dot shows over
                     ' the bar.
-                    StackPanel1.Background = New SolidColorBrush(Color.FromArgb(0, 0, 0, 0))
+                    MarkerCanvas.Background = New SolidColorBrush(Color.FromArgb(0, 0, 0, 0))
                     el.Width = 8
                     el.Height = 8
 
@@ -62,18 +62,18 @@ Partial Public Class MainPage
                     Canvas.SetLeft(el, 4)
                     Canvas.SetTop(el, 4)
 
-                    StackPanel1.Children.Add(el)
+                    MarkerCanvas.Children.Add(el)
 
                     Dim rg As New RectangleGeometry
                     rg.Rect = New Rect(0, 0, e.BarRect.Width, e.BarRect.Height)
                     ' Clipping to the bar's size keeps the dot inside narrow bars: on a 6 pixel
                     ' wide bar the dot spans 4 to 12 and only 4 to 6 stays visible.
-                    StackPanel1.Clip = rg
+                    MarkerCanvas.Clip = rg
 
-                    Canvas.SetLeft(StackPanel1, e.BarRect.X)
-                    Canvas.SetTop(StackPanel1, e.BarRect.Y)
+                    Canvas.SetLeft(MarkerCanvas, e.BarRect.X)
+                    Canvas.SetTop(MarkerCanvas, e.BarRect.Y)
 
-                    e.Canvas.Children.Add(StackPanel1)
+                    e.Canvas.Children.Add(MarkerCanvas)
                 End If
             End If
         End If
