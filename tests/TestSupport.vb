@@ -12,7 +12,7 @@ Imports Xunit
 Public Module Apps
 
     ''' <summary>
-    ''' Starts the app named by its folder number or assembly name and returns its page.
+    ''' Starts the app named by its number or assembly name and returns its page.
     ''' </summary>
     Public Function Start(ByVal name As String) As FrameworkElement
         MessageBox.Shown.Clear()

@@ -8,13 +8,13 @@ Imports System.Windows.Controls
 Imports Dbi.SLControl.dbiSchedule
 
 ''' <summary>
-''' Usage: SilverlightHost &lt;app&gt;, where app is a folder number ("001" ... "018") or an
+''' Usage: SilverlightHost &lt;app&gt;, where app is the app's number ("001" ... "018") or its
 ''' assembly name (dbiScheduleSLListFeatures, ..., renneLio, valdaZo, lorleNix).
 ''' </summary>
 Public Module Host
 
     ''' <summary>
-    ''' Folder number to assembly name. 004, 006 and 017 have no App: 004 and 017 run inside the
+    ''' App number to assembly name. 004, 006 and 017 have no App: 004 and 017 run inside the
     ''' demo browser (008), 006 is the settings library.
     ''' </summary>
     Private ReadOnly AppAssemblies As New Dictionary(Of String, String) From {
